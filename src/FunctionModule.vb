@@ -70,11 +70,10 @@ Module FunctionModule
         Dim pOdAmountTotal As Decimal = Val(jsonData("price")("subTotal").ToString())
         pOdAmountTotal = CDbl(pOdAmountTotal) + Val(jsonData("price")("vatTotal").ToString())
         pOdAmountTotal = CDbl(pOdAmountTotal) - Val(jsonData("price")("discountAmountTotal").ToString())
-        ' LF is replaced before CR, so a CRLF pair becomes ".." and the vbCrLf replace finds
-        ' nothing left.
+        ' CRLF is replaced before LF and CR, so each line break becomes one ".".
+        pOdRemark = Replace(pOdRemark, vbCrLf, ".")  '取代備註中的換行字元
         pOdRemark = Replace(pOdRemark, vbLf, ".")
         pOdRemark = Replace(pOdRemark, vbCr, ".")
-        pOdRemark = Replace(pOdRemark, vbCrLf, ".")  '取代備註中的換行字元
         pOdRemark = Replace(pOdRemark, "'", "")      '取代備註中的單引號
         ' After this the remark holds no ASCII comma.
         pOdRemark = Replace(pOdRemark, ",", "，")      '取代逗號 改為中文字逗號
@@ -165,9 +164,9 @@ L0:
         Dim pOdDate As String = Format(DateTime.Parse(odDate), "yyyy/MM/dd")
         Dim pOdTime As String = Format(DateTime.Parse(odDate), "HH:mm:ss")
 
+        pOdRemark = Replace(pOdRemark, vbCrLf, ".")  '取代備註中的換行字元
         pOdRemark = Replace(pOdRemark, vbLf, ".")
         pOdRemark = Replace(pOdRemark, vbCr, ".")
-        pOdRemark = Replace(pOdRemark, vbCrLf, ".")  '取代備註中的換行字元
         pOdRemark = Replace(pOdRemark, "'", "")      '取代備註中的單引號
         pOdRemark = Replace(pOdRemark, ",", "，")      '取代逗號 改為中文字逗號
         Dim oListView As String = "訂單編號:" & pOdId & vbCrLf & "訂單備註:" & pOdRemark
