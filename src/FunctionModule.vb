@@ -242,7 +242,7 @@ L0:
                             ' modifier that has nested groups.
                             If Not modOp(jj)("selected_modifier_groups") Is Nothing Then
 
-                                If Not String.IsNullOrEmpty(modOp(jj)("selected_modifier_groups")) Then   'Chili Oil
+                                If modOp(jj)("selected_modifier_groups").HasValues Then   'Chili Oil
                                     Dim modOpData As JArray = modOp(jj)("selected_modifier_groups")
                                     For jjj As Integer = 0 To modOpData.Count - 1
                                         If Not modOpData(jjj)("selected_items") Is Nothing Then
