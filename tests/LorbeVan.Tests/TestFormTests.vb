@@ -1,0 +1,55 @@
+Public Class TestFormTests
+    ''' <summary>The order screen over the listed stores FP01 and UE-STORE-0001, with the settings
+    ''' that 上傳 saves, after 下載訂單 for the chosen store; returns the message it showed.</summary>
+    Private Shared Function Download(form As TestForm, storeIndex As Integer) As List(Of String)
+        form.StoreID_ComboBox.SelectedIndex = storeIndex
+        Return Click(form.DownloadOrders_Button)
+    End Function
+
+    Private Shared Function OpenOrderScreen() As TestForm
+        Settings().WebURL = ServiceUrl()
+        Settings().Vendor = "V-ORDERS"
+        Settings().KEY = Key
+        Store.List.Clear()
+        Store.AddStore("FP01", "小店")
+        Store.AddStore("UE-STORE-0001", "大店")
+        Dim form As New TestForm
+        form.Show()
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub DownloadOrders_FillsTheOrderIdsOfTheStoresPlatform()
+        Dim form = OpenOrderScreen()
+        Assert.Equal({"已有訂單1筆"}, Download(form, 0))
+        Assert.Equal({"FP1001"}, form.Orders_ComboBox.Items.Cast(Of Object)().Select(Function(o) o.ToString()))
+        Download(form, 1)
+        Assert.Equal({"UE2002"}, form.Orders_ComboBox.Items.Cast(Of Object)().Select(Function(o) o.ToString()))
+    End Sub
+
+    <Fact>
+    Public Sub OrderItem_ShowsTheOrderParsedByItsPlatform()
+        Dim form = OpenOrderScreen()
+        Download(form, 0)
+        form.Orders_ComboBox.SelectedIndex = 0
+        form.OrderItem_Button.PerformClick()
+        Assert.StartsWith("訂單編號:FP1001_F_", form.Result_TextBox.Text)
+        Download(form, 1)
+        form.Orders_ComboBox.SelectedIndex = 0
+        form.OrderItem_Button.PerformClick()
+        Assert.StartsWith("訂單編號:UE2002_U_", form.Result_TextBox.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ShowRawData_TogglesBetweenRawJsonAndParsedText()
+        Dim form = OpenOrderScreen()
+        Download(form, 1)
+        form.Orders_ComboBox.SelectedIndex = 0
+        form.OrderItem_Button.PerformClick()
+        Dim parsed = form.Result_TextBox.Text
+        form.ShowMessage_CheckBox.Checked = True
+        Assert.Equal(File.ReadAllText(Sample("ubereats_order.txt")), form.Result_TextBox.Text)
+        form.ShowMessage_CheckBox.Checked = False
+        Assert.Equal(parsed, form.Result_TextBox.Text)
+    End Sub
+End Class
