@@ -1,11 +1,19 @@
 Public Class TestFormTests
-    ''' <summary>The order screen over the listed stores FP01 and UE-STORE-0001, with the settings
-    ''' that 上傳 saves, after 下載訂單 for the chosen store; returns the message it showed.</summary>
+    ''' <summary>下載訂單 for the chosen store; returns the message it showed.</summary>
     Private Shared Function Download(form As TestForm, storeIndex As Integer) As List(Of String)
         form.StoreID_ComboBox.SelectedIndex = storeIndex
         Return Click(form.DownloadOrders_Button)
     End Function
 
+    ''' <summary>取得訂單內容 for the first order that 下載訂單 lists for the chosen store.</summary>
+    Private Shared Sub OpenFirstOrder(form As TestForm, storeIndex As Integer)
+        Download(form, storeIndex)
+        form.Orders_ComboBox.SelectedIndex = 0
+        form.OrderItem_Button.PerformClick()
+    End Sub
+
+    ''' <summary>The order screen over the listed stores FP01 and UE-STORE-0001, with the settings
+    ''' that 上傳 saves.</summary>
     Private Shared Function OpenOrderScreen() As TestForm
         Settings().WebURL = ServiceUrl()
         Settings().Vendor = "V-ORDERS"
@@ -30,22 +38,16 @@ Public Class TestFormTests
     <Fact>
     Public Sub OrderItem_ShowsTheOrderParsedByItsPlatform()
         Dim form = OpenOrderScreen()
-        Download(form, 0)
-        form.Orders_ComboBox.SelectedIndex = 0
-        form.OrderItem_Button.PerformClick()
+        OpenFirstOrder(form, 0)
         Assert.StartsWith("訂單編號:FP1001_F_", form.Result_TextBox.Text)
-        Download(form, 1)
-        form.Orders_ComboBox.SelectedIndex = 0
-        form.OrderItem_Button.PerformClick()
+        OpenFirstOrder(form, 1)
         Assert.StartsWith("訂單編號:UE2002_U_", form.Result_TextBox.Text)
     End Sub
 
     <Fact>
     Public Sub ShowRawData_TogglesBetweenRawJsonAndParsedText()
         Dim form = OpenOrderScreen()
-        Download(form, 1)
-        form.Orders_ComboBox.SelectedIndex = 0
-        form.OrderItem_Button.PerformClick()
+        OpenFirstOrder(form, 1)
         Dim parsed = form.Result_TextBox.Text
         form.ShowMessage_CheckBox.Checked = True
         Assert.Equal(File.ReadAllText(Sample("ubereats_order.txt")), form.Result_TextBox.Text)
