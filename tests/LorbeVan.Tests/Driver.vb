@@ -2,13 +2,13 @@
 
 ''' <summary>
 ''' Drives the program's forms as a user does: clicks a button and answers each window that the
-''' click opens (a message box is read and closed), then hands on the program's shared state.
+''' click opens (a message box is read and closed); starts the store service stand-in once.
 ''' </summary>
 Friend Module Driver
     Friend ReadOnly Key As String = "test-key"
     Private _url As String
 
-    ''' <summary>The store service stand-in, started once on a free port, serving data\ as orders.</summary>
+    ''' <summary>The store service stand-in, started once on a free port, serving the sample orders.</summary>
     Friend Function ServiceUrl() As String
         If _url Is Nothing Then
             Dim orders = Path.Combine(Path.GetTempPath(), "LorbeVan.Tests." & Guid.NewGuid().ToString("N"))
