@@ -12,7 +12,7 @@ Public Module StoreStub
         Threading.Thread.Sleep(Threading.Timeout.Infinite)
     End Sub
 
-    Public Function Start(port As Integer, apiKey As String, ordersFolder As String) As HttpListener
+    Public Sub Start(port As Integer, apiKey As String, ordersFolder As String)
         Dim listener As New HttpListener
         listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
         listener.Start()
@@ -30,8 +30,7 @@ Public Module StoreStub
             End Sub)
         worker.IsBackground = True
         worker.Start()
-        Return listener
-    End Function
+    End Sub
 
     Private Sub Answer(context As HttpListenerContext, apiKey As String, ordersFolder As String)
         Dim status = 200, body = ""
