@@ -17,7 +17,7 @@ Public Class MainForm
 
     ' 關閉
     Private Sub Exit_Button_Click(sender As Object, e As EventArgs) Handles Exit_Button.Click
-        End
+        Me.Close()
     End Sub
 
     ' 上傳商家資訊

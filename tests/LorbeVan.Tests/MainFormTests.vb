@@ -108,6 +108,13 @@ Public Class MainFormTests
         Assert.Contains("產品名稱:紅茶" & vbCrLf & "產品單價:30", shown)
     End Sub
 
+    <Fact>
+    Public Sub Exit_ClosesTheMainWindow()
+        Dim form = OpenMainForm()
+        Click(form.Exit_Button)
+        Assert.True(form.IsDisposed)
+    End Sub
+
     Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
