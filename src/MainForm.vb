@@ -157,15 +157,14 @@ L0:
         Exit Function
 L1:
         ErrorSave("Message_Post")
-        Resume Next
+        Resume L0
     End Function
 
     Private Sub Message_Parse(pMessage As String)
-        Dim loResult = JsonConvert.DeserializeObject(Of JObject)(pMessage)
-
         Try
-            ' Only created_at is shown. A read failure replaces the result text with the error
-            ' message.
+            Dim loResult = JsonConvert.DeserializeObject(Of JObject)(pMessage)
+            ' Only created_at is shown. A body that is not a JSON object, or a read failure,
+            ' replaces the result text with the error message.
             Dim vsCrtTime As String = loResult("created_at")
             Dim vsUpdTime As String = loResult("updated_at")
             Result_TextBox.Text = "店家資料建立時間:" + vsCrtTime
@@ -176,14 +175,14 @@ L1:
 
     ''' <summary>
     ''' Embedded double quotes are removed and the value trimmed before wrapping, so ab"c becomes
-    ''' "abc". This keeps the hand-built JSON string from being split by a stray quote.
+    ''' "abc". Backslashes and line breaks are escaped, so the hand-built JSON string stays valid.
     ''' </summary>
     Private Function DQuotStr(pvStr As String) As String
         Dim vsChar As String = Chr(34)
         If InStr(1, pvStr, vsChar) > 0 Then
-            DQuotStr = vsChar + Trim(Replace(pvStr, vsChar, "")) + vsChar
+            DQuotStr = JsonConvert.ToString(Trim(Replace(pvStr, vsChar, "")))
         Else
-            DQuotStr = vsChar + Trim(pvStr) + vsChar
+            DQuotStr = JsonConvert.ToString(Trim(pvStr))
         End If
     End Function
 
@@ -241,7 +240,7 @@ L0:
         Exit Function
 L1:
         ErrorSave("Message_Get")
-        Resume Next
+        Resume L0
     End Function
 
     Private Sub StoreData_Parse(pMessage As String)
