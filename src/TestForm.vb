@@ -20,6 +20,7 @@ Public Class TestForm
         Next
         ' Store.List must hold at least one store, or setting index 0 throws on load.
         StoreID_ComboBox.SelectedIndex = 0
+        Result_TextBox.Tag = "NoData"
     End Sub
 
     Private Sub DownloadOrders_Button_Click(sender As Object, e As EventArgs) Handles DownloadOrders_Button.Click
@@ -65,17 +66,21 @@ Public Class TestForm
         Dim objResponseReader As StreamReader
 
         objHttpWebRequest.Method = "GET"
-        ' GetResponse throws on a non-2xx status. Any 2xx status other than 200 leaves strResult
-        ' empty.
-        objHttpWebResponse = TryCast(objHttpWebRequest.GetResponse(), HttpWebResponse)
-        If objHttpWebResponse.StatusCode = HttpStatusCode.OK Then
-            objResponseStream = objHttpWebResponse.GetResponseStream()
-            objResponseReader = New StreamReader(objResponseStream)
-            strResult = objResponseReader.ReadToEnd()
-            objResponseReader.Close()
-            objResponseStream.Close()
-        End If
-        objHttpWebResponse.Close()
+        ' GetResponse throws on a non-2xx status, a timeout or no connection; the error is saved and
+        ' strResult stays empty, as it does for any 2xx status other than 200.
+        Try
+            objHttpWebResponse = TryCast(objHttpWebRequest.GetResponse(), HttpWebResponse)
+            If objHttpWebResponse.StatusCode = HttpStatusCode.OK Then
+                objResponseStream = objHttpWebResponse.GetResponseStream()
+                objResponseReader = New StreamReader(objResponseStream)
+                strResult = objResponseReader.ReadToEnd()
+                objResponseReader.Close()
+                objResponseStream.Close()
+            End If
+            objHttpWebResponse.Close()
+        Catch ex As WebException
+            ErrorSave("DownloadOrders_Button_Click")
+        End Try
         objHttpWebRequest.Abort()
 
         WriteLog("收到的訊息:" & vbCrLf & strResult)
@@ -142,15 +147,19 @@ Public Class TestForm
         Dim objResponseReader As StreamReader
 
         objHttpWebRequest.Method = "GET"
-        objHttpWebResponse = TryCast(objHttpWebRequest.GetResponse(), HttpWebResponse)
-        If objHttpWebResponse.StatusCode = HttpStatusCode.OK Then
-            objResponseStream = objHttpWebResponse.GetResponseStream()
-            objResponseReader = New StreamReader(objResponseStream)
-            strResult = objResponseReader.ReadToEnd()
-            objResponseReader.Close()
-            objResponseStream.Close()
-        End If
-        objHttpWebResponse.Close()
+        Try
+            objHttpWebResponse = TryCast(objHttpWebRequest.GetResponse(), HttpWebResponse)
+            If objHttpWebResponse.StatusCode = HttpStatusCode.OK Then
+                objResponseStream = objHttpWebResponse.GetResponseStream()
+                objResponseReader = New StreamReader(objResponseStream)
+                strResult = objResponseReader.ReadToEnd()
+                objResponseReader.Close()
+                objResponseStream.Close()
+            End If
+            objHttpWebResponse.Close()
+        Catch ex As WebException
+            ErrorSave("OrderItem_Button_Click")
+        End Try
         objHttpWebRequest.Abort()
 
         WriteLog("收到的訊息:" & vbCrLf & strResult)

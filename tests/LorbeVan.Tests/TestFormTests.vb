@@ -33,6 +33,8 @@ Public Class TestFormTests
         Assert.Equal({"FP1001"}, form.Orders_ComboBox.Items.Cast(Of Object)().Select(Function(o) o.ToString()))
         Download(form, 1)
         Assert.Equal({"UE2002"}, form.Orders_ComboBox.Items.Cast(Of Object)().Select(Function(o) o.ToString()))
+        Settings().KEY = "wrong-key"
+        Assert.Equal({"沒有收到回傳資料"}, Download(form, 0))
     End Sub
 
     <Fact>
@@ -42,11 +44,17 @@ Public Class TestFormTests
         Assert.StartsWith("訂單編號:FP1001_F_", form.Result_TextBox.Text)
         OpenFirstOrder(form, 1)
         Assert.StartsWith("訂單編號:UE2002_U_", form.Result_TextBox.Text)
+        Download(form, 0)
+        form.OrderItem_Button.PerformClick()
+        Assert.Equal("沒有收到資料", form.Result_TextBox.Text)
     End Sub
 
     <Fact>
     Public Sub ShowRawData_TogglesBetweenRawJsonAndParsedText()
         Dim form = OpenOrderScreen()
+        form.ShowMessage_CheckBox.Checked = True
+        form.ShowMessage_CheckBox.Checked = False
+        Assert.Equal("", form.Result_TextBox.Text)
         OpenFirstOrder(form, 1)
         Dim parsed = form.Result_TextBox.Text
         form.ShowMessage_CheckBox.Checked = True
