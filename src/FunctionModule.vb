@@ -194,11 +194,10 @@ L0:
 
             oListView = oListView & vbCrLf & "產品編號:" & pItRemoteCode
             oListView = oListView & vbCrLf & "產品名稱:" & pItName
-            ' Cutting the last two characters turns cents into whole units as text: "12000" →
-            ' "120". The value needs at least two characters for Left to accept the length.
-            oListView = oListView & vbCrLf & "產品單價:" & Left(pItPrice, pItPrice.Length - 2)
+            ' Prices are converted from cents: "12000" → 120, "12345" → 123.45, "0" → 0.
+            oListView = oListView & vbCrLf & "產品單價:" & Val(pItPrice) / 100
             oListView = oListView & vbCrLf & "產品數量:" & pItQuantity
-            oListView = oListView & vbCrLf & "產品金額:" & Left(pItAmount, pItAmount.Length - 2)
+            oListView = oListView & vbCrLf & "產品金額:" & Val(pItAmount) / 100
             oListView = oListView & vbCrLf & "產品備註:" & pRemark
 
             ' The key must exist; an empty array skips modifier parsing.
@@ -222,9 +221,9 @@ L0:
                         oListView = oListView & vbCrLf & "*************"
                         oListView = oListView & vbCrLf & "副餐編號:" & pItRemoteCode
                         oListView = oListView & vbCrLf & "副餐名稱:" & pItName
-                        oListView = oListView & vbCrLf & "副餐單價:" & pItPrice
-                        oListView = oListView & vbCrLf & "副餐數量:" & pItQuantity
-                        ' The amount is converted from cents: 2500 → 25.
+                        oListView = oListView & vbCrLf & "副餐單價:" & Val(pItPrice) / 100
+                        oListView = oListView & vbCrLf & "副餐數量:" & pItOpQty
+                        ' The price and amount are converted from cents: 2500 → 25.
                         oListView = oListView & vbCrLf & "副餐金額:" & Val(pItAmount) / 100
 
                         ' An id ending in "N" marks a flavour choice. Its name is put in front of

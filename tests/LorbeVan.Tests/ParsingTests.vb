@@ -7,6 +7,14 @@ Public Class ParsingTests
     End Sub
 
     <Fact>
+    Public Sub UberEatsItemPrices_AreConvertedFromCents()
+        Dim order = Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Sample("ubereats_order.txt")))
+        order("cart")("items")(1)("price")("base_unit_price")("amount") = 0
+        order("cart")("items")(1)("price")("base_total_price")("amount") = 3050
+        Assert.Contains("產品單價:0" & vbCrLf & "產品數量:1" & vbCrLf & "產品金額:30.5", UberEatsParsing(order.ToString()))
+    End Sub
+
+    <Fact>
     Public Sub RemarkLineBreaks_EachBecomeOneDot()
         Dim remark = "A" & vbCrLf & "B" & vbLf & "C"
         Dim foodPanda = Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Sample("foodpanda_order.txt")))
