@@ -9,9 +9,9 @@ Imports Newtonsoft.Json
 
 Public Class MainForm
     ' 驗證伺服器憑證
-    Public Function AcceptAllCertifications(sender As Object, certification As X509Certificate, chain As X509Chain, sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
-        ' Despite the name, this returns True only when no policy errors are reported, so default
-        ' certificate checks still decide.
+    Public Function ValidateServerCertificate(sender As Object, certificate As X509Certificate, chain As X509Chain, sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
+        ' Returns True only when no policy errors are reported, so default certificate checks
+        ' still decide.
         Return sslPolicyErrors = System.Net.Security.SslPolicyErrors.None
     End Function
 
@@ -118,7 +118,7 @@ Public Class MainForm
 
         ' ServicePointManager settings are process-wide, so this callback and TLS 1.2 only apply
         ' to every later request in the app too.
-        ServicePointManager.ServerCertificateValidationCallback = AddressOf AcceptAllCertifications
+        ServicePointManager.ServerCertificateValidationCallback = AddressOf ValidateServerCertificate
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         Dim responseFromServer = ""
         Dim vUri As Uri = New Uri(vsWebURL)
@@ -206,7 +206,7 @@ L1:
         vsWebURL = vsWebURL + Vendor_TextBox.Text.Trim() + "/api/v1/stores"
         WriteLog("送出的網址:" + vbCrLf + vsWebURL)
 
-        ServicePointManager.ServerCertificateValidationCallback = AddressOf AcceptAllCertifications
+        ServicePointManager.ServerCertificateValidationCallback = AddressOf ValidateServerCertificate
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         Dim responseFromServer = ""
         Dim vUri As Uri = New Uri(vsWebURL)

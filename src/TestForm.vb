@@ -7,9 +7,9 @@ Imports System.Security.Cryptography.X509Certificates
 
 Public Class TestForm
     ''' <summary>
-    ''' Despite the name, this accepts a server certificate only when there are no policy errors.
+    ''' Accepts a server certificate only when there are no policy errors.
     ''' </summary>
-    Public Function AcceptAllCertifications(ByVal sender As Object, ByVal certification As X509Certificate, ByVal chain As X509Chain, ByVal sslPolicyErrors As SslPolicyErrors) As Boolean
+    Public Function ValidateServerCertificate(ByVal sender As Object, ByVal certificate As X509Certificate, ByVal chain As X509Chain, ByVal sslPolicyErrors As SslPolicyErrors) As Boolean
         Return sslPolicyErrors = SslPolicyErrors.None
     End Function
 
@@ -46,7 +46,7 @@ Public Class TestForm
 
         ' Both settings live on ServicePointManager and apply to every later request in the
         ' process.
-        ServicePointManager.ServerCertificateValidationCallback = New RemoteCertificateValidationCallback(AddressOf AcceptAllCertifications)
+        ServicePointManager.ServerCertificateValidationCallback = New RemoteCertificateValidationCallback(AddressOf ValidateServerCertificate)
         ' Replaces the enabled protocols with TLS 1.2 alone.
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
@@ -128,7 +128,7 @@ Public Class TestForm
 
         WriteLog("送出的網址:" & vbCrLf & strURL)
 
-        ServicePointManager.ServerCertificateValidationCallback = New RemoteCertificateValidationCallback(AddressOf AcceptAllCertifications)
+        ServicePointManager.ServerCertificateValidationCallback = New RemoteCertificateValidationCallback(AddressOf ValidateServerCertificate)
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
         Dim strResult As String = ""
