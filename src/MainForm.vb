@@ -131,10 +131,10 @@ Public Class MainForm
         request.Headers.Add("x-api-key", ApiKey_TextBox.Text.Trim())
         req.Method = "POST"
 
-        Dim newsream As Stream = req.GetRequestStream()
-        newsream.Write(sendarray, 0, sendarray.Length)
-        newsream.Flush()
-        newsream.Close()
+        Dim requestStream As Stream = req.GetRequestStream()
+        requestStream.Write(sendarray, 0, sendarray.Length)
+        requestStream.Flush()
+        requestStream.Close()
 
         Dim response = req.GetResponse()
         Dim res = TryCast(response, HttpWebResponse)
