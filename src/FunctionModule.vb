@@ -68,8 +68,8 @@ Module FunctionModule
         ' Total = subTotal + vatTotal - discountAmountTotal, e.g. 200 + 10 - 30 = 180. Val reads
         ' only a leading number, so a non-numeric field counts as 0.
         Dim pOdAmountTotal As Decimal = Val(jsonData("price")("subTotal").ToString())
-        pOdAmountTotal = CDbl(pOdAmountTotal) + Val(jsonData("price")("vatTotal").ToString())
-        pOdAmountTotal = CDbl(pOdAmountTotal) - Val(jsonData("price")("discountAmountTotal").ToString())
+        pOdAmountTotal = pOdAmountTotal + Val(jsonData("price")("vatTotal").ToString())
+        pOdAmountTotal = pOdAmountTotal - Val(jsonData("price")("discountAmountTotal").ToString())
         ' CRLF is replaced before LF and CR, so each line break becomes one ".".
         pOdRemark = Replace(pOdRemark, vbCrLf, ".")  '取代備註中的換行字元
         pOdRemark = Replace(pOdRemark, vbLf, ".")

@@ -113,7 +113,7 @@ Public Class MainForm
         vsWebURL = vsWebURL + Vendor_TextBox.Text.Trim() + "/api/v1/store"
         WriteLog("送出的網址:" + vbCrLf + vsWebURL)
 
-        Dim sendarray As [Byte]() = System.Text.Encoding.UTF8.GetBytes(psSendMsg)
+        Dim sendarray As Byte() = System.Text.Encoding.UTF8.GetBytes(psSendMsg)
         WriteLog("送出的資料:" + vbCrLf + psSendMsg)
 
         ' ServicePointManager settings are process-wide, so this callback and TLS 1.2 only apply
@@ -121,14 +121,12 @@ Public Class MainForm
         ServicePointManager.ServerCertificateValidationCallback = AddressOf ValidateServerCertificate
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         Dim responseFromServer = ""
-        Dim vUri As Uri = New Uri(vsWebURL)
-        Dim request = WebRequest.Create(vsWebURL)
-        Dim req = TryCast(request, HttpWebRequest)
+        Dim req = TryCast(WebRequest.Create(vsWebURL), HttpWebRequest)
         req.KeepAlive = True
         ' Timeout is in milliseconds, so this is 30 seconds.
         req.Timeout = 30 * 1000
-        request.ContentType = "application/json"
-        request.Headers.Add("x-api-key", ApiKey_TextBox.Text.Trim())
+        req.ContentType = "application/json"
+        req.Headers.Add("x-api-key", ApiKey_TextBox.Text.Trim())
         req.Method = "POST"
 
         Dim requestStream As Stream = req.GetRequestStream()
@@ -136,8 +134,7 @@ Public Class MainForm
         requestStream.Flush()
         requestStream.Close()
 
-        Dim response = req.GetResponse()
-        Dim res = TryCast(response, HttpWebResponse)
+        Dim res = TryCast(req.GetResponse(), HttpWebResponse)
 
         If res.StatusCode = HttpStatusCode.OK Then
             Dim dataStream As Stream = res.GetResponseStream()
@@ -209,17 +206,14 @@ L1:
         ServicePointManager.ServerCertificateValidationCallback = AddressOf ValidateServerCertificate
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         Dim responseFromServer = ""
-        Dim vUri As Uri = New Uri(vsWebURL)
-        Dim request = WebRequest.Create(vsWebURL)
-        Dim req = TryCast(request, HttpWebRequest)
+        Dim req = TryCast(WebRequest.Create(vsWebURL), HttpWebRequest)
         req.KeepAlive = True
         req.Timeout = 30 * 1000
-        request.ContentType = "application/json"
-        request.Headers.Add("x-api-key", ApiKey_TextBox.Text.Trim())
+        req.ContentType = "application/json"
+        req.Headers.Add("x-api-key", ApiKey_TextBox.Text.Trim())
         req.Method = "GET"
 
-        Dim response = req.GetResponse()
-        Dim res = TryCast(response, HttpWebResponse)
+        Dim res = TryCast(req.GetResponse(), HttpWebResponse)
 
         If res.StatusCode = HttpStatusCode.OK Then
             Dim dataStream As Stream = res.GetResponseStream()

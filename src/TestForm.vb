@@ -52,15 +52,13 @@ Public Class TestForm
 
         Dim strResult As String = ""
 
-        Dim objURI As New Uri(strURL)
         Dim objHttpWebRequest As HttpWebRequest, objHttpWebResponse As HttpWebResponse
 
-        Dim objRequest As WebRequest = WebRequest.Create(strURL)
-        TryCast(objRequest, HttpWebRequest).KeepAlive = True
-        TryCast(objRequest, HttpWebRequest).Timeout = 30000
-        objHttpWebRequest = TryCast(objRequest, HttpWebRequest)
-        objRequest.ContentType = "application/json"
-        objRequest.Headers.Add("x-api-key", My.Settings.KEY)
+        objHttpWebRequest = TryCast(WebRequest.Create(strURL), HttpWebRequest)
+        objHttpWebRequest.KeepAlive = True
+        objHttpWebRequest.Timeout = 30000
+        objHttpWebRequest.ContentType = "application/json"
+        objHttpWebRequest.Headers.Add("x-api-key", My.Settings.KEY)
 
         Dim objResponseStream As Stream
         Dim objResponseReader As StreamReader
@@ -133,15 +131,13 @@ Public Class TestForm
 
         Dim strResult As String = ""
 
-        Dim objURI As New Uri(strURL)
         Dim objHttpWebRequest As HttpWebRequest, objHttpWebResponse As HttpWebResponse
 
-        Dim objRequest As WebRequest = WebRequest.Create(strURL)
-        TryCast(objRequest, HttpWebRequest).KeepAlive = True
-        TryCast(objRequest, HttpWebRequest).Timeout = 30000
-        objHttpWebRequest = TryCast(objRequest, HttpWebRequest)
-        objRequest.ContentType = "application/json"
-        objRequest.Headers.Add("x-api-key", My.Settings.KEY)
+        objHttpWebRequest = TryCast(WebRequest.Create(strURL), HttpWebRequest)
+        objHttpWebRequest.KeepAlive = True
+        objHttpWebRequest.Timeout = 30000
+        objHttpWebRequest.ContentType = "application/json"
+        objHttpWebRequest.Headers.Add("x-api-key", My.Settings.KEY)
 
         Dim objResponseStream As Stream
         Dim objResponseReader As StreamReader
