@@ -125,9 +125,6 @@ Module FunctionModule
 L0:
         On Error Resume Next
         FoodPandaParsing = ""
-        Exit Function
-        Resume Next
-        Return FoodPandaParsing
     End Function
 #End Region
 

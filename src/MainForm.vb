@@ -175,7 +175,7 @@ L1:
     ''' "abc". Backslashes and line breaks are escaped, so the hand-built JSON string stays valid.
     ''' </summary>
     Private Function DQuotStr(pvStr As String) As String
-        Dim vsChar As String = Chr(34)
+        Dim vsChar As String = ControlChars.Quote
         If InStr(1, pvStr, vsChar) > 0 Then
             DQuotStr = JsonConvert.ToString(Trim(Replace(pvStr, vsChar, "")))
         Else

@@ -24,7 +24,7 @@ Public Class Store
     ''' <summary>
     ''' Appends without checking for an existing ID, so duplicate IDs are kept.
     ''' </summary>
-    Public Overloads Shared Sub AddStore(pStoreID As String, pStoreName As String)
+    Public Shared Sub AddStore(pStoreID As String, pStoreName As String)
         Dim newStore As New Store(pStoreID, pStoreName)
         List.Add(newStore)
     End Sub
